@@ -173,7 +173,7 @@ Public Class IdentificationForm
     Public Sub UpdateEventLog(ByVal data As String)
         If (textBoxStatus.InvokeRequired) Then
             Dim d As New UpdateGUIDelegate(AddressOf UpdateEventLog)
-            Me.Invoke(d, New Object() {data})
+            textBoxStatus.Invoke(d, New Object() {data})
         Else
             textBoxStatus.Text = textBoxStatus.Text + data + vbCrLf
             ' Moving the caret to the end keeps the newest line scrolled into view.
