@@ -340,12 +340,11 @@ Public Class IdentificationForm
         Dim IsNewUser As Boolean = _Users.UserExists(New DPFP.ID.UserID(textBoxUserName.Text))
 
         ' IsNewUser is True when the typed name is already in _Users. A new User is built when
-        ' nothing is selected or the name is unknown. A stored user is fetched when the name
-        ' exists but differs from the list selection. Otherwise the selected user keeps receiving
-        ' templates.
-        If ((_ActiveUser Is Nothing) Or (Not (IsNewUser))) Then
+        ' the name is unknown; otherwise the stored user of that name is fetched, whatever is
+        ' selected or was left active by a failed enroll.
+        If (Not (IsNewUser)) Then
             _ActiveUser = New DPFP.ID.User(textBoxUserName.Text)
-        ElseIf (IsNewUser = True) And (Not (listBoxUsers.SelectedItem.ToString = textBoxUserName.Text)) Then
+        ElseIf (IsNewUser = True) Then
             _ActiveUser = _Users.Item(New DPFP.ID.UserID(textBoxUserName.Text))
         End If
 
@@ -362,7 +361,10 @@ Public Class IdentificationForm
 
         'Register Template
         Try
-            Dim myTemplate As New DPFP.Template(System.IO.File.OpenRead(textBoxTemplateFilename.Text))
+            Dim myTemplate As DPFP.Template
+            Using templateStream As System.IO.FileStream = System.IO.File.OpenRead(textBoxTemplateFilename.Text)
+                myTemplate = New DPFP.Template(templateStream)
+            End Using
 
             'Check if template is already registered
             IdentifyTemplate(myTemplate)

@@ -157,6 +157,16 @@ Public Class JobTests
         Touch("alice-left")
         Assert.Contains("No enrolled fingerprints match supplied fingerprint.", Log)
         Assert.DoesNotContain("alice: Identified.", Log)
+
+        Enroll("bob", DPFP.ID.FingerPosition.RightThumb, WriteFile("b2.fpt", "bob-right"))
+        Assert.Equal("Template status: 2/100", Status)
+        Touch("bob-right")
+        Assert.Contains("bob: Identified.", Log)
+
+        Enroll("carol", DPFP.ID.FingerPosition.LeftIndex, IO.Path.Combine(_Folder, "missing.fpt"))
+        Enroll("bob", DPFP.ID.FingerPosition.RightMiddle, WriteFile("b3.fpt", "bob-middle"))
+        Assert.Equal({"bob"}, Users.Cast(Of String)())
+        Assert.Equal("Template status: 3/100", Status)
     End Sub
 
     <Fact>
