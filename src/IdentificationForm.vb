@@ -344,7 +344,7 @@ Public Class IdentificationForm
         ' selected or was left active by a failed enroll.
         If (Not (IsNewUser)) Then
             _ActiveUser = New DPFP.ID.User(textBoxUserName.Text)
-        ElseIf (IsNewUser = True) Then
+        Else
             _ActiveUser = _Users.Item(New DPFP.ID.UserID(textBoxUserName.Text))
         End If
 
