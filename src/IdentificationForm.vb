@@ -337,12 +337,11 @@ Public Class IdentificationForm
     End Sub
 
     Private Sub buttonRegister_Click(ByVal sender As Object, ByVal e As EventArgs) Handles buttonRegister.Click
-        Dim IsNewUser As Boolean = _Users.UserExists(New DPFP.ID.UserID(textBoxUserName.Text))
+        Dim IsEnrolledUser As Boolean = _Users.UserExists(New DPFP.ID.UserID(textBoxUserName.Text))
 
-        ' IsNewUser is True when the typed name is already in _Users. A new User is built when
-        ' the name is unknown; otherwise the stored user of that name is fetched, whatever is
-        ' selected or was left active by a failed enroll.
-        If (Not (IsNewUser)) Then
+        ' A new User is built when the typed name is unknown; otherwise the stored user of that
+        ' name is fetched, whatever is selected or was left active by a failed enroll.
+        If (Not (IsEnrolledUser)) Then
             _ActiveUser = New DPFP.ID.User(textBoxUserName.Text)
         Else
             _ActiveUser = _Users.Item(New DPFP.ID.UserID(textBoxUserName.Text))
